@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Runtime.CompilerServices;
 using ICSharpCode.SharpZipLib;
-using ICSharpCode.SharpZipLib.Checksums;
+using ICSharpCode.SharpZipLib.Checksum;
 using ICSharpCode.SharpZipLib.Zip;
 using Dalrenix.My;
 
@@ -63,7 +63,7 @@ namespace Dalrenix
             var Str = new ZipInputStream(File.OpenRead(ArchZip));
             // Pone el valor de la variable en 0.
             Per = 0;
-            TotBytes = (long)Str.Length;
+            TotBytes = new FileInfo(ArchZip).Length;
 
             // EVENTO: INICIALIZACION ---------------------------------------------
             if (ProgressIniEvent != null)
@@ -163,7 +163,7 @@ namespace Dalrenix
             var Str = new ZipInputStream(File.OpenRead(ArchZip));
             // Pone el valor de la variable en 0.
             Per = 0;
-            TotBytes = (long)Str.Length;
+            TotBytes = new FileInfo(ArchZip).Length;
 
             // EVENTO: INICIALIZACION ---------------------------------------------
             if (ProgressIniEvent != null)
@@ -303,7 +303,7 @@ namespace Dalrenix
         public void Archs_Zip(string[] NomArchs, string NomArchZip, bool IncluirPath = true)
         {
 
-            var Tmp = new ICSharpCode.SharpZipLib.Checksums.Crc32();
+            var Tmp = new ICSharpCode.SharpZipLib.Checksum.Crc32();
             var osSal = new ZipOutputStream(File.Create(NomArchZip));
 
             osSal.SetLevel(7);
@@ -329,9 +329,9 @@ namespace Dalrenix
                     Pth = withBlock.GetParentPath(sFile);
                     if (IncluirPath == true)
                     {
-                        if (Pth.LastIndexOf(@"\") != -1)
+                        if (Pth.LastIndexOf(Path.DirectorySeparatorChar) != -1)
                         {
-                            Pth = Pth.Substring(Pth.LastIndexOf(@"\") + 1);
+                            Pth = Pth.Substring(Pth.LastIndexOf(Path.DirectorySeparatorChar) + 1);
                             NomArch = Pth + @"/" + NomArch;
                         }
                     }
