@@ -15,6 +15,7 @@ Public Class GE_RICCltTests
         Assert.Equal("http://127.0.0.1:9/", Frm.txtSvr.Text)
         Assert.Equal(_Dir, Frm.psPthSel.SelPth)
         Assert.Equal(5D, Frm.upMin.Value)
+        Frm.mnuSal.PerformClick()
 
         Global.Dalrenix.My.MySettings.Default.FldrRIC = ""
         Frm_Abr()
