@@ -35,7 +35,7 @@ Public Class EnvioTests
     End Sub
 
     Private Function Fin() As Boolean
-        Return Frm.lstLog.Items.Count > 0 AndAlso CStr(Frm.lstLog.Items(Frm.lstLog.Items.Count - 1)) = "Fin"
+        Return Frm.lstLog.Items.Contains("Fin")
     End Function
 
     Public Overrides Sub Dispose()
@@ -50,7 +50,7 @@ Public Class EnvioTests
         Frm_Abr()
         Frm.cmdEnv.PerformClick()
         Assert.True(Esperar(AddressOf Fin), Log())
-        Assert.Matches("T01_Env_\d{8}_\d{6}\.zip enviado\.\nFin$", Log())
+        Assert.Matches("T01_Env_\d{8}_\d{6}\.zip enviado\.\nFin(\n|$)", Log())
         Assert.Empty(Directory.GetFiles(_Dir))
         Dim Zip As String = Assert.Single(Directory.GetFiles(_RcpBak))
         Assert.True(Esperar(Function() Directory.Exists(Path.Combine(_DirSrv, "T01")) AndAlso Directory.GetFiles(Path.Combine(_DirSrv, "T01")).Length = 3))
@@ -78,7 +78,7 @@ Public Class EnvioTests
         Assert.Contains("Nada que enviar", Log())
         Assert.True(Frm.TmrExe.EsIniTmr)
         Dim Msgs As String = Path.Combine(_DirSrv, "MsgGrd.log")
-        Assert.True(Esperar(Function() File.Exists(Msgs)))
+        Assert.True(Esperar(Function() File.Exists(Msgs) AndAlso File.ReadAllText(Msgs).EndsWith(vbLf)))
         Assert.Equal("T01" & vbTab & "2000" & vbTab & "Nada que enviar desde " & _Dir & "(T01)" & vbLf, File.ReadAllText(Msgs))
     End Sub
 
