@@ -7,8 +7,4 @@ Public Class AboutBox
         End With
     End Sub
 
-    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        Me.Close()
-    End Sub
-
 End Class

@@ -7,7 +7,6 @@ Public Class UC_TmrExe
     Private _Hor As Integer
     Private _Min As Integer
     Private _HorFin As DateTime
-    Private _EsIniTmr As Boolean
 
 #Region "Propiedades"
     Public Property EsEnMin() As Boolean
@@ -21,7 +20,7 @@ Public Class UC_TmrExe
 
     Public ReadOnly Property EsIniTmr() As Boolean
         Get
-            Return _EsIniTmr
+            Return tmrSeg.Enabled
         End Get
     End Property
 #End Region
@@ -40,14 +39,12 @@ Public Class UC_TmrExe
             _HorFin = Today.AddHours(_Hor).AddMinutes(_Min)
             If _HorFin <= Now Then _HorFin = _HorFin.AddDays(1)
         End If
-        _EsIniTmr = True
         tmrSeg.Start()
         Tmp_Mst(_HorFin - Now)
     End Sub
 
     Public Sub Stop_Tmr()
         tmrSeg.Stop()
-        _EsIniTmr = False
     End Sub
 
     Private Sub Tmp_Mst(ByVal Queda As TimeSpan)
