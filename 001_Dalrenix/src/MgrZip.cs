@@ -139,7 +139,7 @@ namespace Dalrenix
 
                 if (ProgressInfoEvent != null)
                     ProgressInfoEvent(Per);
-                Per = checked((byte)(Per + 1));
+                Per = unchecked((byte)(Per + 1));
             }
 
             Str.Close();
@@ -238,7 +238,7 @@ namespace Dalrenix
 
                 if (ProgressInfoEvent != null)
                     ProgressInfoEvent(Per);
-                Per = checked((byte)(Per + 1));
+                Per = unchecked((byte)(Per + 1));
             }
 
             Str.Close();
@@ -307,8 +307,8 @@ namespace Dalrenix
             var osSal = new ZipOutputStream(File.Create(NomArchZip));
 
             osSal.SetLevel(7);
-            byte I = 0;
-            byte J = checked((byte)(NomArchs.Length - 1));
+            int I = 0;
+            int J = NomArchs.Length - 1;
             foreach (string sFile in NomArchs)
             {
                 // lee en la ruta de origen
@@ -356,7 +356,7 @@ namespace Dalrenix
 
                 if (ProgressInfoEvent != null)
                     ProgressInfoEvent(J == 0 ? (byte)100 : checked((byte)Math.Round((double)(I * 100) / (double)J)));
-                I = unchecked((byte)(I + 1));
+                I = checked(I + 1);
             }
 
             // close the stream
@@ -390,7 +390,7 @@ namespace Dalrenix
                 }
 
                 if (ProgressInfoEvent != null)
-                    ProgressInfoEvent(checked((byte)I));
+                    ProgressInfoEvent(unchecked((byte)I));
                 I = checked(I + 1);
             }
 

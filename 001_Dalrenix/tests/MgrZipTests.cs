@@ -101,5 +101,34 @@ namespace Dalrenix.Tests
 
             Assert.Throws<FileNotFoundException>(() => Mgr.Arch_Zip(Zip, Path.Combine(_Dir, "no.txt"), 9, 4096));
         }
+
+        [Fact]
+        public void Archivos_de_mas_de_255_entradas_o_ninguna()
+        {
+            var Mgr = new MgrZip();
+            byte Ult = 0;
+            Mgr.ProgressInfo += p => Ult = p;
+            var Noms = new string[300];
+            for (int i = 0; i < Noms.Length; i++)
+                Noms[i] = "f" + i + ".txt";
+            var Zip = Path.Combine(_Dir, "paq.zip");
+            Mgr.Archs_Zip(Archs_Cre(Noms), Zip, false);
+            Assert.Equal(100, Ult);
+            Assert.Equal(300, Mgr.ArchenZip_ObtLst(Zip).Count);
+
+            var Dst = Path.Combine(_Dir, "Dst");
+            Directory.CreateDirectory(Dst);
+            Exception Err = null;
+            Mgr.Arch_UnzipAll(Zip, Dst, ref Err);
+            Assert.Null(Err);
+            Assert.Equal(300, Directory.GetFiles(Dst).Length);
+            string Nom = null;
+            Mgr.Arch_Unzip(Zip, "f299.txt", _Dir, ref Nom, ref Err);
+            Assert.Equal("contenido de f299.txt", File.ReadAllText(Nom));
+
+            var Vac = Path.Combine(_Dir, "vac.zip");
+            Mgr.Archs_Zip(new string[0], Vac, false);
+            Assert.Empty(Mgr.ArchenZip_ObtLst(Vac));
+        }
     }
 }

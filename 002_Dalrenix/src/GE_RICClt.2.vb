@@ -70,7 +70,7 @@ Partial Public Class GE_RICClt
 
         'Prepara msg
         Dim WebClt As New System.Net.WebClient
-        Par = String.Format("?IDRc={0}&TipEvnRc={1}&Msg={2}", IdRc, CInt(wenRC_TipEvn_Enum.Fte_Ntf), Msg)
+        Par = String.Format("?IDRc={0}&TipEvnRc={1}&Msg={2}", IdRc, CInt(TipEvnRc), Uri.EscapeDataString(Msg))
         UrlMsgCom = String.Format("{0}MsgGrd.ashx{1}", _SvrWeb, Par)
         Msg_Set(String.Format("Mensaje: {0}", UrlMsgCom.ToString))
         AddHandler WebClt.DownloadStringCompleted, AddressOf WebCltMsg_DownloadStringCompleted
@@ -109,7 +109,7 @@ Partial Public Class GE_RICClt
         Pth_Src = _FldrRIC
 
         'Prepara el nombre del archivo
-        NmArchComprimido = String.Format("{0}_Env_{1:yyyyMMdd_hhmmss}.zip", _IdRIC, Now)
+        NmArchComprimido = String.Format("{0}_Env_{1:yyyyMMdd_HHmmss}.zip", _IdRIC, Now)
         PthLnXc = My.Computer.FileSystem.CombinePath(Pth_Src, NmArchComprimido)
 
         'Crea fuente si no existe
@@ -126,6 +126,7 @@ Partial Public Class GE_RICClt
         Next
         If NroArchs = 0 Then
             Msg_Set("Nada que enviar")
+            _EsViaBoton = False
             Env_Msg(_IdRIC, wenRC_TipEvn_Enum.Fte_Ntf, String.Format("Nada que enviar desde {0}({1})", Pth_Src, _IdRIC))
             TmrExe.HorIniExe_Set(_Hor, _Min)
             TmrExe.EsEnMin = True

@@ -223,6 +223,7 @@ Public Class GE_RICClt
                     SetLst("No hay parámetros para " & IdRic_Lcl & "...")
                 End If
             End If
+            If Not EsFndIdRic Then Exit Sub 'Sin parámetros se conserva la configuración actual
 
             txtSvr.Text = Srv_Lcl
             If _SvrWeb <> Srv_Lcl Then

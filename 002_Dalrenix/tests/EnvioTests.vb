@@ -80,6 +80,14 @@ Public Class EnvioTests
         Dim Msgs As String = Path.Combine(_DirSrv, "MsgGrd.log")
         Assert.True(Esperar(Function() File.Exists(Msgs) AndAlso File.ReadAllText(Msgs).EndsWith(vbLf)))
         Assert.Equal("T01" & vbTab & "2000" & vbTab & "Nada que enviar desde " & _Dir & "(T01)" & vbLf, File.ReadAllText(Msgs))
+
+        'El envío manual sin archivos no impide que la cuenta vuelva a empezar tras el siguiente envío
+        Archs_Cre("a.txt")
+        Frm.cmdDet.PerformClick()
+        Frm.upMin.Value = 0
+        Frm.cmdIni.PerformClick()
+        Assert.True(Esperar(AddressOf Fin), Log())
+        Assert.True(Frm.TmrExe.EsIniTmr)
     End Sub
 
     <Fact>
@@ -123,6 +131,9 @@ Public Class EnvioTests
         Frm.txtIdRIC.Text = "zz9"
         Frm.mnuBscCfg.PerformClick()
         Assert.Contains("No hay parámetros para ZZ9...", Log())
+        Assert.Equal(Svr, Frm.txtSvr.Text)
+        Assert.Equal(_Dir, Global.Dalrenix.My.MySettings.Default.FldrRIC)
+        Assert.False(Frm.TmrExe.EsIniTmr)
 
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9/")
         Frm.mnuElimLog.PerformClick()
