@@ -83,7 +83,7 @@ namespace Dalrenix
                     break;
                 sNomArch = My.MyProject.Computer.FileSystem.GetName(Ent.Name);
 
-                if (string.CompareOrdinal(Ent.Name, ArchenZip) == 0 & Ent.IsDirectory == false)
+                if (Ent.Name == ArchenZip && Ent.IsDirectory == false)
                 {
                     NomArchUnZip = My.MyProject.Computer.FileSystem.CombinePath(PthDst, sNomArch);
                     if (File.Exists(NomArchUnZip))
@@ -95,10 +95,8 @@ namespace Dalrenix
                         }
                         catch (Exception ex)
                         {
-                            var ex1 = new Exception();
-                            ex1 = ex;
                             res = false;
-                            Err = ex1;
+                            Err = ex;
                         }
                     }
                     else
@@ -116,13 +114,11 @@ namespace Dalrenix
                     }
                     catch (Exception e)
                     {
-                        var ex2 = new Exception();
-                        ex2 = e;
-                        Err = ex2;
+                        Err = e;
                         break;
                     }
 
-                    var data = new byte[2048 + 1];
+                    var data = new byte[size];
                     while (true)
                     {
                         size = Str.Read(data, 0, size);
@@ -195,10 +191,8 @@ namespace Dalrenix
                         }
                         catch (Exception ex)
                         {
-                            var ex1 = new Exception();
-                            ex1 = ex;
                             res = false;
-                            Err = ex1;
+                            Err = ex;
                         }
                     }
                     else
@@ -216,13 +210,11 @@ namespace Dalrenix
                         }
                         catch (Exception e)
                         {
-                            var ex2 = new Exception();
-                            ex2 = e;
-                            Err = ex2;
+                            Err = e;
                             break;
                         }
 
-                        var data = new byte[2048 + 1];
+                        var data = new byte[size];
                         while (true)
                         {
                             size = Str.Read(data, 0, size);
@@ -303,7 +295,7 @@ namespace Dalrenix
         public void Archs_Zip(string[] NomArchs, string NomArchZip, bool IncluirPath = true)
         {
 
-            var Tmp = new ICSharpCode.SharpZipLib.Checksum.Crc32();
+            var Crc = new Crc32();
             var osSal = new ZipOutputStream(File.Create(NomArchZip));
 
             osSal.SetLevel(7);
@@ -316,37 +308,32 @@ namespace Dalrenix
                 var fs = File.OpenRead(sFile);
 
                 // calculate the crc for zip entry
-                var buffer = new byte[checked((int)(fs.Length - 1) + 1)];
+                var buffer = new byte[checked((int)fs.Length)];
 
                 fs.Read(buffer, 0, buffer.Length);
 
                 // crea una nueva entrada en el flujo de salida
-                string NomArch;
-                string Pth;
+                string NomArch = My.MyProject.Computer.FileSystem.GetName(sFile);
+                string Pth = My.MyProject.Computer.FileSystem.GetParentPath(sFile);
+                if (IncluirPath == true)
                 {
-                    var withBlock = My.MyProject.Computer.FileSystem;
-                    NomArch = withBlock.GetName(sFile);
-                    Pth = withBlock.GetParentPath(sFile);
-                    if (IncluirPath == true)
+                    if (Pth.LastIndexOf(Path.DirectorySeparatorChar) != -1)
                     {
-                        if (Pth.LastIndexOf(Path.DirectorySeparatorChar) != -1)
-                        {
-                            Pth = Pth.Substring(Pth.LastIndexOf(Path.DirectorySeparatorChar) + 1);
-                            NomArch = Pth + @"/" + NomArch;
-                        }
+                        Pth = Pth.Substring(Pth.LastIndexOf(Path.DirectorySeparatorChar) + 1);
+                        NomArch = Pth + @"/" + NomArch;
                     }
                 }
 
-                NomArch = ICSharpCode.SharpZipLib.Zip.ZipEntry.CleanName(NomArch);
-                var ent = new ICSharpCode.SharpZipLib.Zip.ZipEntry(NomArch);
+                NomArch = ZipEntry.CleanName(NomArch);
+                var ent = new ZipEntry(NomArch);
 
                 ent.DateTime = DateTime.Now;
                 ent.Size = fs.Length;
                 fs.Close();
 
-                Tmp.Reset();
-                Tmp.Update(buffer);
-                ent.Crc = Tmp.Value;
+                Crc.Reset();
+                Crc.Update(buffer);
+                ent.Crc = Crc.Value;
 
                 // add the entry to the zip stream
                 osSal.PutNextEntry(ent);
@@ -355,7 +342,7 @@ namespace Dalrenix
                 osSal.Write(buffer, 0, buffer.Length);
 
                 if (ProgressInfoEvent != null)
-                    ProgressInfoEvent(J == 0 ? (byte)100 : checked((byte)Math.Round((double)(I * 100) / (double)J)));
+                    ProgressInfoEvent(J == 0 ? (byte)100 : (byte)Math.Round(I * 100.0 / J));
                 I = checked(I + 1);
             }
 
@@ -369,7 +356,7 @@ namespace Dalrenix
 
         public List<string> ArchenZip_ObtLst(string ArchivoZip)
         {
-            int I = default;
+            int I = 0;
             var Item = new List<string>();
             string sNomArch;
 
