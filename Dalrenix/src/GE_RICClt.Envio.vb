@@ -72,7 +72,7 @@ Partial Public Class GE_RICClt
         Dim WebClt As New System.Net.WebClient
         Par = String.Format("?IDRc={0}&TipEvnRc={1}&Msg={2}", IdRc, CInt(TipEvnRc), Uri.EscapeDataString(Msg))
         UrlMsgCom = String.Format("{0}MsgGrd.ashx{1}", _SvrWeb, Par)
-        Msg_Set(String.Format("Mensaje: {0}", UrlMsgCom.ToString))
+        Msg_Set(String.Format("Mensaje: {0}", UrlMsgCom))
         AddHandler WebClt.DownloadStringCompleted, AddressOf WebCltMsg_DownloadStringCompleted
         UrlMsgEnv = New Uri(UrlMsgCom)
         WebClt.UseDefaultCredentials = True
@@ -102,7 +102,7 @@ Partial Public Class GE_RICClt
         Dim Pth_Src As String
         Dim MgrZip1 As MgrZip
         Dim NmArchComprimido As String = ""
-        Dim PthLnXc As String = ""
+        Dim PthArchZip As String = ""
         MgrZip1 = New MgrZip
         TmrExe.Stop_Tmr()
         'Prepara los archivos a enviar
@@ -110,7 +110,7 @@ Partial Public Class GE_RICClt
 
         'Prepara el nombre del archivo
         NmArchComprimido = String.Format("{0}_Env_{1:yyyyMMdd_HHmmss}.zip", _IdRIC, Now)
-        PthLnXc = My.Computer.FileSystem.CombinePath(Pth_Src, NmArchComprimido)
+        PthArchZip = My.Computer.FileSystem.CombinePath(Pth_Src, NmArchComprimido)
 
         'Crea fuente si no existe
         DirExs_Cre(Pth_Src)
@@ -135,11 +135,11 @@ Partial Public Class GE_RICClt
             Exit Sub
         Else
             Msg_Set("Comprimiendo archivos...")
-            MgrZip1.Archs_Zip(_ArrArch, PthLnXc, False)
+            MgrZip1.Archs_Zip(_ArrArch, PthArchZip, False)
         End If
         Msg_Set(String.Format("Intentado enviar {0}", NmArchComprimido))
         _ArchZip = NmArchComprimido
-        Arch_Env(PthLnXc)
+        Arch_Env(PthArchZip)
         Scr_Mdo()
     End Sub
 
@@ -148,7 +148,7 @@ Partial Public Class GE_RICClt
             .SvrWeb = _SvrWeb
             .IdRIC = _IdRIC
             .FldrRIC = _FldrRIC
-            .Min = (upMin.Value.ToString)
+            .Min = upMin.Value.ToString
         End With
     End Sub
 

@@ -113,7 +113,7 @@ Public Class GE_RICClt
         Msg_Set("Completado " & e.ProgressPercentage & "%")
     End Sub
 
-    Private Sub WebClt_UploadFileCompleted(ByVal sendesr As Object, ByVal e As System.Net.UploadFileCompletedEventArgs)
+    Private Sub WebClt_UploadFileCompleted(ByVal sender As Object, ByVal e As System.Net.UploadFileCompletedEventArgs)
         If e.Cancelled Then Msg_Set("Cancelado")
         If e.Error IsNot Nothing Then
             Msg_Set("Error: " & e.Error.Message)
